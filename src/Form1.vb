@@ -547,7 +547,7 @@ Public Class Form1
                         ' month and the day.
                         dbf_file_data(1) = Year(Now()) - 1900 'year
                         dbf_file_data(2) = Month(Now())    'month
-                        dbf_file_data(3) = Day(Now())  'day
+                        dbf_file_data(3) = DateAndTime.Day(Now())  'day
 
                         ' Bytes 4 to 7 hold the record count, which is only known after the loop
                         ' and is filled in at the end. The header length and record length follow

@@ -392,4 +392,16 @@ Module Module1
             Return (100)
         End If
     End Function
+
+    ''' <summary>
+    ''' Writes an options file of the settings dialogs into the application data folder that Form1
+    ''' reads it from, creating the folder when it is missing.
+    ''' </summary>
+    Sub Write_Options_File(ByVal File_Name As String, ByVal Options As String)
+        If Not My.Computer.FileSystem.DirectoryExists("c:\Documents and Settings\All Users\Application Data\ElteFen 922") Then
+            My.Computer.FileSystem.CreateDirectory("c:\Documents and Settings\All Users\Application Data\ElteFen 922")
+        End If
+
+        My.Computer.FileSystem.WriteAllText("c:\Documents and Settings\All Users\Application Data\ElteFen 922\" + File_Name, Options, False)
+    End Sub
 End Module
