@@ -17,14 +17,14 @@ Partial Class KML_Options
         Me.Label1.AutoSize = True
         Me.Label1.Location = New System.Drawing.Point(12, 15)
         Me.Label1.Name = "Label1"
-        Me.Label1.Size = New System.Drawing.Size(106, 13)
+        Me.Label1.Size = New System.Drawing.Size(120, 13)
         Me.Label1.TabIndex = 0
         Me.Label1.Text = "Placemark Title Column"
         '
         'ComboBox1
         '
         Me.ComboBox1.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.ComboBox1.Location = New System.Drawing.Point(140, 12)
+        Me.ComboBox1.Location = New System.Drawing.Point(170, 12)
         Me.ComboBox1.Name = "ComboBox1"
         Me.ComboBox1.Size = New System.Drawing.Size(180, 21)
         Me.ComboBox1.TabIndex = 1
@@ -40,7 +40,7 @@ Partial Class KML_Options
         '
         'OK_Button
         '
-        Me.OK_Button.Location = New System.Drawing.Point(164, 75)
+        Me.OK_Button.Location = New System.Drawing.Point(194, 75)
         Me.OK_Button.Name = "OK_Button"
         Me.OK_Button.Size = New System.Drawing.Size(75, 23)
         Me.OK_Button.TabIndex = 3
@@ -49,7 +49,7 @@ Partial Class KML_Options
         'Cancel_Button
         '
         Me.Cancel_Button.DialogResult = System.Windows.Forms.DialogResult.Cancel
-        Me.Cancel_Button.Location = New System.Drawing.Point(245, 75)
+        Me.Cancel_Button.Location = New System.Drawing.Point(275, 75)
         Me.Cancel_Button.Name = "Cancel_Button"
         Me.Cancel_Button.Size = New System.Drawing.Size(75, 23)
         Me.Cancel_Button.TabIndex = 4
@@ -59,7 +59,7 @@ Partial Class KML_Options
         '
         Me.AcceptButton = Me.OK_Button
         Me.CancelButton = Me.Cancel_Button
-        Me.ClientSize = New System.Drawing.Size(332, 110)
+        Me.ClientSize = New System.Drawing.Size(362, 110)
         Me.Controls.Add(Me.Cancel_Button)
         Me.Controls.Add(Me.OK_Button)
         Me.Controls.Add(Me.GPS_ACC_Checkbox)
