@@ -5,9 +5,10 @@
 here=$(cd "$(dirname "$0")" && pwd)
 dotnet build -v q -nologo "$here/src/QuabeRo.vbproj" && dotnet build -v q -nologo "$here/stubs/Unit922.vbproj" || exit 1
 if [ -z "$DISPLAY" ]; then
-    Xvfb :99 & export DISPLAY=:99
+    Xvfb :99 & xvfb=$!
+    export DISPLAY=:99
 fi
 "$here/stubs/unit922.sh" /dev/ttyUSB0 unit922.log & unit=$!
 while [ ! -e /dev/ttyUSB0 ]; do sleep 0.2; done
 MONO_CONFIG=$("$here/stubs/mono-config.sh") mono "$here/src/bin/Debug/net48/QuabeRo.exe"
-kill $unit
+kill $unit $xvfb

@@ -1,11 +1,12 @@
 ' Stand-in for the 922 measuring unit, a device that can't be had here. It answers the unit's
 ' line protocol, as QuabeRo sends it, on standard input and output, which unit922.sh joins to a
 ' pseudo-terminal. It keeps its records, six comment texts and GPS datum while it runs; the
-' records come from the data file named as its first argument. BEEP is written to standard error.
+' records come from the data file named as its first argument, less its # lines. BEEP is written
+' to standard error.
 Module Unit922
 
     Sub Main(ByVal Args() As String)
-        Dim Records As New List(Of String)(System.IO.File.ReadAllLines(Args(0)).Where(Function(Line) Line.Length > 0))
+        Dim Records As New List(Of String)(System.IO.File.ReadAllLines(Args(0)).Where(Function(Line) Line.Length > 0 AndAlso Not Line.StartsWith("#")))
         Dim Comments() As String = {"Pass", "Fail", "Faded", "Damaged", "Dirty", "Retest"}
         Dim Datum As String = "100"
         Dim Command As String = Console.ReadLine()

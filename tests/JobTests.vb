@@ -88,13 +88,12 @@ Public Class JobTests
         Save_Option("kml_options.txt", "KML_GPS_ACCURACY=1" + vbCrLf + "TITLECOLUMN=9")
         Run(Sub()
                 Fill_Grid(Records)
+                Set_Comment_Texts("Pass", "Fail", "c", "d", "e", "f")
                 Main_Window.SaveDataFileToolStripMenuItem.PerformClick()
             End Sub, Choose_File(Saved, 2), Press("OK"))
 
-        Dim Kml = XDocument.Load(Saved)
-        Dim Ns As XNamespace = "http://www.opengis.net/kml/2.2"
-        Assert.Equal({"BC0001", "BC0002", "BC0003", "BC0005"}, Kml.Descendants(Ns + "Placemark").Select(Function(Placemark) Placemark.Element(Ns + "name").Value))
-        Assert.Equal(4, Kml.Descendants(Ns + "LineString").Count())
+        Assert.Equal({"BC0001 #Style-Green", "BC0002 #Style-Green", "BC0003 #Style-Red", "BC0005 #Style-Red"}, Kml_Names_And_Styles(Saved))
+        Assert.Equal(4, Text.RegularExpressions.Regex.Matches(File.ReadAllText(Saved), "<LineString>").Count)
         Assert.Equal({"4 Records Written to " + Saved}, Messages)
     End Sub
 

@@ -6,11 +6,6 @@ Public Class RuleTests
         Return "1,1,1,1,1,2026-12-01 09:00:00," + Latitude + ",105  5.1234'W,3,BC1," + Slots + "," + Comment
     End Function
 
-    Private Shared Function Kml_Names_And_Styles(ByVal Saved As String) As String()
-        Dim Ns As XNamespace = "http://www.opengis.net/kml/2.2"
-        Return XDocument.Load(Saved).Descendants(Ns + "Placemark").Select(Function(Placemark) Placemark.Element(Ns + "name").Value + " " + Placemark.Element(Ns + "styleUrl").Value).ToArray()
-    End Function
-
     <Fact>
     Sub Positions_Turn_Into_Decimal_Degrees_Negative_For_South_And_West()
         Run(Sub()

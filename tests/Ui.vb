@@ -163,6 +163,12 @@ Friend Module Ui
         Main_Window.Label1.Text = Records.Length.ToString() + " Records"
     End Sub
 
+    ''' <summary>The name and style of each placemark of a saved KML file.</summary>
+    Function Kml_Names_And_Styles(ByVal Saved As String) As String()
+        Dim Ns As XNamespace = "http://www.opengis.net/kml/2.2"
+        Return XDocument.Load(Saved).Descendants(Ns + "Placemark").Select(Function(Placemark) Placemark.Element(Ns + "name").Value + " " + Placemark.Element(Ns + "styleUrl").Value).ToArray()
+    End Function
+
     Function New_Folder() As String
         Return Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString())).FullName + "/"
     End Function
