@@ -83,6 +83,12 @@ Public Class Form1
         Dim test_latitude As String
         Dim test_longitude As String
 
+        ' The unit writes its numbers with "." for decimals, so the exports read and write them in
+        ' the invariant culture, whatever the user's locale. The user's culture is set back at the
+        ' end.
+        Dim user_culture As System.Globalization.CultureInfo = System.Threading.Thread.CurrentThread.CurrentCulture
+        System.Threading.Thread.CurrentThread.CurrentCulture = System.Globalization.CultureInfo.InvariantCulture
+
         ' Read options for csv output
 
         If My.Computer.FileSystem.FileExists("c:\Documents and Settings\All Users\Application Data\ElteFen 922\csv_options.txt") Then
@@ -278,8 +284,9 @@ Public Class Form1
                     'write as google earth .kml file
                     'create file header
 
+                    Dim objWriter As System.IO.StreamWriter = Nothing
                     Try
-                        Dim objWriter As New System.IO.StreamWriter(SaveFileDialog1.FileName, False)
+                        objWriter = New System.IO.StreamWriter(SaveFileDialog1.FileName, False)
                         objWriter.WriteLine("<?xml version=""1.0"" encoding=""UTF-8""?>")
 
                         objWriter.WriteLine("<kml xmlns=""http://www.opengis.net/kml/2.2"">")
@@ -371,7 +378,7 @@ Public Class Form1
                                 For Meas_ID = 0 To 11
 
                                     If Meas_ID = 0 Then
-                                        objWriter.WriteLine("    <name>" + row.Cells(kml_title_col).Value + "</name>")
+                                        objWriter.WriteLine("    <name>" + System.Security.SecurityElement.Escape(row.Cells(kml_title_col).Value) + "</name>")
                                         objWriter.WriteLine("    <description>")
                                         objWriter.WriteLine("       Measurement #" + row.Cells(Meas_ID).Value)
                                     ElseIf Meas_ID = 1 Then
@@ -410,13 +417,13 @@ Public Class Form1
                                         R_hslope = row.Cells(Meas_ID).Value / 111325 / Math.Cos(test_latitude * Math.PI / 180)
                                         R_vslope = row.Cells(Meas_ID).Value / 111325
                                     ElseIf Meas_ID = 9 Then
-                                        objWriter.WriteLine("       Barcode = " + row.Cells(Meas_ID).Value)
+                                        objWriter.WriteLine("       Barcode = " + System.Security.SecurityElement.Escape(row.Cells(Meas_ID).Value))
                                     ElseIf Meas_ID = 10 Then
                                         objWriter.WriteLine("       Standard Comments:")
                                         ' The cell holds the digit summary built during upload,
                                         ' for example "13" for slots 1 and 3.
                                         If row.Cells(Meas_ID).Value.ToString().Contains("1") Then
-                                            objWriter.WriteLine("         (" + TextBox1.Text + ")")
+                                            objWriter.WriteLine("         (" + System.Security.SecurityElement.Escape(TextBox1.Text) + ")")
                                             ' Marker colour follows the comment text, not the slot
                                             ' number. Slot 1 text containing "pass" gives green
                                             ' and slot 2 text containing "fail" gives red. Red
@@ -426,22 +433,22 @@ Public Class Form1
                                             End If
                                         End If
                                         If row.Cells(Meas_ID).Value.ToString().Contains("2") Then
-                                            objWriter.WriteLine("         (" + TextBox2.Text + ")")
+                                            objWriter.WriteLine("         (" + System.Security.SecurityElement.Escape(TextBox2.Text) + ")")
                                             If (LCase(TextBox2.Text).Contains("fail")) Then
                                                 Style_ID = 2
                                             End If
                                         End If
                                         If row.Cells(Meas_ID).Value.ToString().Contains("3") Then
-                                            objWriter.WriteLine("         (" + TextBox3.Text + ")")
+                                            objWriter.WriteLine("         (" + System.Security.SecurityElement.Escape(TextBox3.Text) + ")")
                                         End If
                                         If row.Cells(Meas_ID).Value.ToString().Contains("4") Then
-                                            objWriter.WriteLine("         (" + TextBox4.Text + ")")
+                                            objWriter.WriteLine("         (" + System.Security.SecurityElement.Escape(TextBox4.Text) + ")")
                                         End If
                                         If row.Cells(Meas_ID).Value.ToString().Contains("5") Then
-                                            objWriter.WriteLine("         (" + TextBox5.Text + ")")
+                                            objWriter.WriteLine("         (" + System.Security.SecurityElement.Escape(TextBox5.Text) + ")")
                                         End If
                                         If row.Cells(Meas_ID).Value.ToString().Contains("6") Then
-                                            objWriter.WriteLine("         (" + TextBox6.Text + ")")
+                                            objWriter.WriteLine("         (" + System.Security.SecurityElement.Escape(TextBox6.Text) + ")")
                                         End If
 
                                     ElseIf Meas_ID = 11 Then
@@ -520,6 +527,8 @@ Public Class Form1
 
                     Catch ex As Exception
 
+                        ' Closes what was written so far, so the file is not left open
+                        If objWriter IsNot Nothing Then objWriter.Close()
                         MsgBox(ex.Message)
 
                     End Try
@@ -1068,9 +1077,9 @@ Public Class Form1
                         End Try
 
 
-                        ' The companion names replace ".shp" in the chosen path, so all four files
-                        ' share one base name and folder.
-                        shxfilename = Replace(SaveFileDialog1.FileName, ".shp", ".shx")
+                        ' The companion names replace the extension of the chosen path, so all four
+                        ' files share one base name and folder.
+                        shxfilename = System.IO.Path.ChangeExtension(SaveFileDialog1.FileName, ".shx")
 
                         Try
                             StatusLabel.Text = "Saving .shx file"
@@ -1081,7 +1090,7 @@ Public Class Form1
                             MsgBox(ex.Message)
                         End Try
 
-                        dbffilename = Replace(SaveFileDialog1.FileName, ".shp", ".dbf")
+                        dbffilename = System.IO.Path.ChangeExtension(SaveFileDialog1.FileName, ".dbf")
 
                         Try
                             StatusLabel.Text = "Saving .dbf file"
@@ -1092,7 +1101,7 @@ Public Class Form1
                             MsgBox(ex.Message)
                         End Try
 
-                        prjfilename = Replace(SaveFileDialog1.FileName, ".shp", ".prj")
+                        prjfilename = System.IO.Path.ChangeExtension(SaveFileDialog1.FileName, ".prj")
 
                         Try
                             StatusLabel.Text = "Saving .prj file"
@@ -1121,6 +1130,7 @@ Public Class Form1
 
         ' Reached on every path, including a cancelled dialog, which never set the wait cursor.
         Me.Cursor = Cursors.Default
+        System.Threading.Thread.CurrentThread.CurrentCulture = user_culture
 
     End Sub
 

@@ -357,7 +357,7 @@ Module Module1
     End Function
 
     ''' <summary>
-    ''' Reads the datum index from text whose first space-separated token is the number. Returns 1
+    ''' Reads the datum index from text whose first space-separated token is the number. Returns 0
     ''' to 109, or 100 for an empty or out-of-range first token. No return type is declared, so the
     ''' Integer comes back as Object.
     ''' </summary>
@@ -372,11 +372,11 @@ Module Module1
         ' fails. The length test below is what catches empty input.
         If pltArray.Length > 0 Then
             If pltArray(0).Length > 0 Then
-                ' Only 1 to 109 pass, so index 0 (ADINDAN) is never returned from here and falls
-                ' to 100 instead. CInt throws InvalidCastException for a non-numeric first token
+                ' Only 0 to 109 pass, the entries of both datum tables.
+                ' CInt throws InvalidCastException for a non-numeric first token
                 ' such as "WGS", and OverflowException past the Integer range. Neither is caught
                 ' here. A fractional token is rounded, so "2.5" gives 2 and "3.6" gives 4.
-                If CInt(pltArray(0)) > 0 And CInt(pltArray(0)) < 110 Then
+                If CInt(pltArray(0)) >= 0 And CInt(pltArray(0)) < 110 Then
                     Return (CInt(pltArray(0)))
                 Else
                     ' 100 is the WORLD GEODETIC SYSTEM 1984 entry in both datum tables, and it is

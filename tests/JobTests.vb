@@ -88,12 +88,18 @@ Public Class JobTests
         Save_Option("kml_options.txt", "KML_GPS_ACCURACY=1" + vbCrLf + "TITLECOLUMN=9")
         Run(Sub()
                 Fill_Grid(Records)
-                Set_Comment_Texts("Pass", "Fail", "c", "d", "e", "f")
+                Set_Comment_Texts("Pass & <ok>", "Fail", "c", "d", "e", "f")
+                ' In a locale with a decimal comma
+                Dim Culture = Thread.CurrentThread.CurrentCulture
+                Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
                 Main_Window.SaveDataFileToolStripMenuItem.PerformClick()
+                Thread.CurrentThread.CurrentCulture = Culture
             End Sub, Choose_File(Saved, 2), Press("OK"))
 
         Assert.Equal({"BC0001 #Style-Green", "BC0002 #Style-Green", "BC0003 #Style-Red", "BC0005 #Style-Red"}, Kml_Names_And_Styles(Saved))
         Assert.Equal(4, Text.RegularExpressions.Regex.Matches(File.ReadAllText(Saved), "<LineString>").Count)
+        Assert.Contains("<coordinates>-105.08539,40.5752,0</coordinates>", File.ReadAllText(Saved))
+        Assert.Contains("(Pass &amp; &lt;ok&gt;)", File.ReadAllText(Saved))
         Assert.Equal({"4 Records Written to " + Saved}, Messages)
     End Sub
 
@@ -180,7 +186,7 @@ Public Class JobTests
     Sub Gps_Settings_Sets_The_Units_Datum()
         Start_Unit()
         Run(Sub()
-                Main_Window.TextBox7.Text = "100 - " + GetDatumName(100)
+                Main_Window.TextBox7.Text = "0 - " + GetDatumName(0)
                 Main_Window.GPSSettingsToolStripMenuItem.PerformClick()
                 Main_Window.Button1.PerformClick()
                 Assert.Equal("27 - " + GetDatumName(27), Main_Window.TextBox7.Text)
@@ -188,7 +194,7 @@ Public Class JobTests
             Sub(Dialog)
                 Dim Settings = CType(Dialog, GPS_Options_Dialog)
                 Assert.Equal(110, Settings.ComboBox1.Items.Count)
-                Assert.Equal("100 " + GetDatumName(100), Settings.ComboBox1.Text)
+                Assert.Equal("0 " + GetDatumName(0), Settings.ComboBox1.Text)
                 Settings.ComboBox1.SelectedIndex = 27
                 Settings.OK_Button.PerformClick()
             End Sub)

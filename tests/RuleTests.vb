@@ -129,7 +129,7 @@ Public Class RuleTests
     Sub Datum_Numbers_Are_Read_From_Text_And_The_Tables_Hold_0_To_109()
         Assert.Equal(27, Get_GPS_Datum_Num_From_Text_box("27 - EUROPEAN 1950"))
         Assert.Equal(109, Get_GPS_Datum_Num_From_Text_box("109 Dutch"))
-        Assert.Equal(100, Get_GPS_Datum_Num_From_Text_box("0 ADINDAN"))
+        Assert.Equal(0, Get_GPS_Datum_Num_From_Text_box("0 ADINDAN"))
         Assert.Equal(100, Get_GPS_Datum_Num_From_Text_box("110"))
         Assert.Equal(100, Get_GPS_Datum_Num_From_Text_box(""))
 
