@@ -286,12 +286,11 @@ Module Module1
     ''' </summary>
     Function Read_Last_Serial_Port()
         Dim fileOne As String
-        Dim readzach As Boolean
+        Dim port_found As Boolean
         ' Stays False unless a field from the file matches a list item, and it decides the COM0
         ' fallback below.
-        readzach = False
+        port_found = False
 
-        Dim parseserplt As String
         'This function attempts to set the last serial port selected as the default value
         'the program ALWAYS starts with COM1 or COM7 or whatever is set in the ElteFen Serial 
         'port dialog. This is a shortcut for the first time in operation. If the user is switching
@@ -320,19 +319,18 @@ Module Module1
                         Dim currentField As String
 
                         For Each currentField In currentRow
-                            parseserplt = currentField
                             ' Items.Contains compares strings exactly, so case must match the
                             ' list: "com3" does not find "COM3". TextFieldParser trims spaces
                             ' around fields by default. The list must already be filled before
                             ' this runs, or nothing matches and the port ends as COM0.
-                            If Com_Port_Dialog.Com_Port_922.Items.Contains(parseserplt) Then
-                                Com_Port_Dialog.Com_Port_922.SetItemChecked(Com_Port_Dialog.Com_Port_922.Items.IndexOf(parseserplt), True)
+                            If Com_Port_Dialog.Com_Port_922.Items.Contains(currentField) Then
+                                Com_Port_Dialog.Com_Port_922.SetItemChecked(Com_Port_Dialog.Com_Port_922.Items.IndexOf(currentField), True)
                                 ' Every matching field is checked in the list, and earlier checks
                                 ' are not cleared here. Several saved ports therefore leave
                                 ' several items checked, while port2use keeps only the last match
                                 ' read.
-                                port2use = parseserplt
-                                readzach = True
+                                port2use = currentField
+                                port_found = True
                             End If
                         Next
                     Catch ex As Microsoft.VisualBasic.FileIO.MalformedLineException
@@ -344,7 +342,7 @@ Module Module1
             End Using
 
         End If
-        If readzach = False Then
+        If port_found = False Then
             ' COM0 marks that no saved port matched, which includes a missing or empty file.
             port2use = "COM0"
 
@@ -362,22 +360,22 @@ Module Module1
     ''' Integer comes back as Object.
     ''' </summary>
     Function Get_GPS_Datum_Num_From_Text_box(ByVal text_string As String)
-        Dim pltArray() As String
+        Dim datum_tokens() As String
 
         ' With no space, the first token is the whole text. With a leading space, the first token
         ' is empty. Example: "12 ASTRO B4 SOROL ATOLL–Tern Island" gives "12".
-        pltArray = Split(text_string, " ")
+        datum_tokens = Split(text_string, " ")
 
         ' Split always returns at least one element, even for empty text, so this test never
         ' fails. The length test below is what catches empty input.
-        If pltArray.Length > 0 Then
-            If pltArray(0).Length > 0 Then
+        If datum_tokens.Length > 0 Then
+            If datum_tokens(0).Length > 0 Then
                 ' Only 0 to 109 pass, the entries of both datum tables.
                 ' CInt throws InvalidCastException for a non-numeric first token
                 ' such as "WGS", and OverflowException past the Integer range. Neither is caught
                 ' here. A fractional token is rounded, so "2.5" gives 2 and "3.6" gives 4.
-                If CInt(pltArray(0)) >= 0 And CInt(pltArray(0)) < 110 Then
-                    Return (CInt(pltArray(0)))
+                If CInt(datum_tokens(0)) >= 0 And CInt(datum_tokens(0)) < 110 Then
+                    Return (CInt(datum_tokens(0)))
                 Else
                     ' 100 is the WORLD GEODETIC SYSTEM 1984 entry in both datum tables, and it is
                     ' the default for any first token out of range.
