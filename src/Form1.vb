@@ -76,9 +76,9 @@ Public Class Form1
         Dim usekml_gps_accuracy As Boolean
         Dim csv_output_comments As Boolean
         Dim csv_output_gps_datum As Boolean
-        Dim csv_input_file As String
-        Dim csv_data_string As String
-        Dim S_user_comments() As String
+        Dim options_input_file As String
+        Dim user_comment As String
+        Dim S_gps_datum() As String
         Dim kml_title_col As Integer
         Dim test_latitude As String
         Dim test_longitude As String
@@ -92,16 +92,16 @@ Public Class Form1
         ' Read options for csv output
 
         If My.Computer.FileSystem.FileExists("c:\Documents and Settings\All Users\Application Data\ElteFen 922\csv_options.txt") Then
-            csv_input_file = My.Computer.FileSystem.ReadAllText("c:\Documents and Settings\All Users\Application Data\ElteFen 922\csv_options.txt")
+            options_input_file = My.Computer.FileSystem.ReadAllText("c:\Documents and Settings\All Users\Application Data\ElteFen 922\csv_options.txt")
             ' Options are found as substrings anywhere in the file. Any value other than "=1", or
             ' a missing key, counts as off.
-            If csv_input_file.Contains("Output_Comments=1") Then
+            If options_input_file.Contains("Output_Comments=1") Then
                 csv_output_comments = True
             Else
                 csv_output_comments = False
             End If
 
-            If csv_input_file.Contains("Output_GPS_Datum=1") Then
+            If options_input_file.Contains("Output_GPS_Datum=1") Then
                 csv_output_gps_datum = True
             Else
                 csv_output_gps_datum = False
@@ -116,9 +116,9 @@ Public Class Form1
 
         If My.Computer.FileSystem.FileExists("c:\Documents and Settings\All Users\Application Data\ElteFen 922\kml_options.txt") Then
 
-            csv_input_file = My.Computer.FileSystem.ReadAllText("c:\Documents and Settings\All Users\Application Data\ElteFen 922\kml_options.txt")
+            options_input_file = My.Computer.FileSystem.ReadAllText("c:\Documents and Settings\All Users\Application Data\ElteFen 922\kml_options.txt")
 
-            If csv_input_file.Contains("KML_GPS_ACCURACY=1") Then
+            If options_input_file.Contains("KML_GPS_ACCURACY=1") Then
                 usekml_gps_accuracy = True
             Else
                 usekml_gps_accuracy = False
@@ -126,29 +126,29 @@ Public Class Form1
 
             ' The tests run from 11 downward because "TITLECOLUMN=1" is also found inside
             ' "TITLECOLUMN=10" and "=11". Testing the lower numbers first would pick 1 for both.
-            If csv_input_file.Contains("TITLECOLUMN=11") Then
+            If options_input_file.Contains("TITLECOLUMN=11") Then
                 kml_title_col = 11
-            ElseIf csv_input_file.Contains("TITLECOLUMN=10") Then
+            ElseIf options_input_file.Contains("TITLECOLUMN=10") Then
                 kml_title_col = 10
-            ElseIf csv_input_file.Contains("TITLECOLUMN=9") Then
+            ElseIf options_input_file.Contains("TITLECOLUMN=9") Then
                 kml_title_col = 9
-            ElseIf csv_input_file.Contains("TITLECOLUMN=8") Then
+            ElseIf options_input_file.Contains("TITLECOLUMN=8") Then
                 kml_title_col = 8
-            ElseIf csv_input_file.Contains("TITLECOLUMN=7") Then
+            ElseIf options_input_file.Contains("TITLECOLUMN=7") Then
                 kml_title_col = 7
-            ElseIf csv_input_file.Contains("TITLECOLUMN=6") Then
+            ElseIf options_input_file.Contains("TITLECOLUMN=6") Then
                 kml_title_col = 6
-            ElseIf csv_input_file.Contains("TITLECOLUMN=5") Then
+            ElseIf options_input_file.Contains("TITLECOLUMN=5") Then
                 kml_title_col = 5
-            ElseIf csv_input_file.Contains("TITLECOLUMN=4") Then
+            ElseIf options_input_file.Contains("TITLECOLUMN=4") Then
                 kml_title_col = 4
-            ElseIf csv_input_file.Contains("TITLECOLUMN=3") Then
+            ElseIf options_input_file.Contains("TITLECOLUMN=3") Then
                 kml_title_col = 3
-            ElseIf csv_input_file.Contains("TITLECOLUMN=2") Then
+            ElseIf options_input_file.Contains("TITLECOLUMN=2") Then
                 kml_title_col = 2
-            ElseIf csv_input_file.Contains("TITLECOLUMN=1") Then
+            ElseIf options_input_file.Contains("TITLECOLUMN=1") Then
                 kml_title_col = 1
-            ElseIf csv_input_file.Contains("TITLECOLUMN=0") Then
+            ElseIf options_input_file.Contains("TITLECOLUMN=0") Then
                 kml_title_col = 0
             Else
                 kml_title_col = 0
@@ -252,12 +252,12 @@ Public Class Form1
                         objWriter.WriteLine("GPS Datum")
 
                         Try
-                            S_user_comments = Split(TextBox7.Text, " ")
+                            S_gps_datum = Split(TextBox7.Text, " ")
                             ' Only datums 0 to 108 are written as numbers. Other numbers are
                             ' written as "-1", and text that does not parse is written as "100".
                             ' The loader also maps "-1" to 100.
-                            If CInt(S_user_comments(0)) >= 0 And CInt(S_user_comments(0)) < 109 Then
-                                objWriter.WriteLine(S_user_comments(0))
+                            If CInt(S_gps_datum(0)) >= 0 And CInt(S_gps_datum(0)) < 109 Then
+                                objWriter.WriteLine(S_gps_datum(0))
                             Else
                                 objWriter.WriteLine("-1")
                             End If
@@ -375,31 +375,31 @@ Public Class Form1
                                 ' The description opens at column 0 and closes at 11. Latitude (6)
                                 ' must be converted before the accuracy circle (8) uses it, and
                                 ' longitude (7) prints both coordinates once both are known.
-                                For Meas_ID = 0 To 11
+                                For column_num = 0 To 11
 
-                                    If Meas_ID = 0 Then
+                                    If column_num = 0 Then
                                         objWriter.WriteLine("    <name>" + System.Security.SecurityElement.Escape(row.Cells(kml_title_col).Value) + "</name>")
                                         objWriter.WriteLine("    <description>")
-                                        objWriter.WriteLine("       Measurement #" + row.Cells(Meas_ID).Value)
-                                    ElseIf Meas_ID = 1 Then
-                                        objWriter.WriteLine("       Legend 0.2° = " + row.Cells(Meas_ID).Value)
-                                    ElseIf Meas_ID = 2 Then
-                                        objWriter.WriteLine("       Legend 0.5° = " + row.Cells(Meas_ID).Value)
-                                    ElseIf Meas_ID = 3 Then
-                                        objWriter.WriteLine("       Background 0.2° = " + row.Cells(Meas_ID).Value)
-                                    ElseIf Meas_ID = 4 Then
-                                        objWriter.WriteLine("       Background 0.5° = " + row.Cells(Meas_ID).Value)
-                                    ElseIf Meas_ID = 5 Then
-                                        objWriter.WriteLine("       Date-Time = " + row.Cells(Meas_ID).Value)
-                                    ElseIf Meas_ID = 6 Then
-                                        test_latitude = row.Cells(Meas_ID).Value
+                                        objWriter.WriteLine("       Measurement #" + row.Cells(column_num).Value)
+                                    ElseIf column_num = 1 Then
+                                        objWriter.WriteLine("       Legend 0.2° = " + row.Cells(column_num).Value)
+                                    ElseIf column_num = 2 Then
+                                        objWriter.WriteLine("       Legend 0.5° = " + row.Cells(column_num).Value)
+                                    ElseIf column_num = 3 Then
+                                        objWriter.WriteLine("       Background 0.2° = " + row.Cells(column_num).Value)
+                                    ElseIf column_num = 4 Then
+                                        objWriter.WriteLine("       Background 0.5° = " + row.Cells(column_num).Value)
+                                    ElseIf column_num = 5 Then
+                                        objWriter.WriteLine("       Date-Time = " + row.Cells(column_num).Value)
+                                    ElseIf column_num = 6 Then
+                                        test_latitude = row.Cells(column_num).Value
                                         test_latitude = Convert_Data_2_Decimal(test_latitude)
                                         If test_latitude = "-1" Then
                                             MsgBox("Error Processing Latitude on Record Number " + Record_count.ToString())
                                             test_latitude = "0.0"
                                         End If
-                                    ElseIf Meas_ID = 7 Then
-                                        test_longitude = row.Cells(Meas_ID).Value
+                                    ElseIf column_num = 7 Then
+                                        test_longitude = row.Cells(column_num).Value
                                         test_longitude = Convert_Data_2_Decimal(test_longitude)
                                         If test_longitude = "-1" Then
                                             MsgBox("Error Processing Longitude on Record Number " + Record_count.ToString())
@@ -408,21 +408,21 @@ Public Class Form1
 
                                         objWriter.WriteLine("       Longitude = " + test_longitude)
                                         objWriter.WriteLine("       Latitude = " + test_latitude)
-                                    ElseIf Meas_ID = 8 Then
-                                        objWriter.WriteLine("       Accuracy = ±" + row.Cells(Meas_ID).Value + " Meters")
+                                    ElseIf column_num = 8 Then
+                                        objWriter.WriteLine("       Accuracy = ±" + row.Cells(column_num).Value + " Meters")
                                         ' Converts metres to degrees at about 111325 m per degree,
                                         ' and the east-west span grows by 1/cos(latitude). For
                                         ' example, 5 m at latitude 60° gives 5 / 111325 ≈
                                         ' 0.0000449° north-south and 0.0000898° east-west.
-                                        R_hslope = row.Cells(Meas_ID).Value / 111325 / Math.Cos(test_latitude * Math.PI / 180)
-                                        R_vslope = row.Cells(Meas_ID).Value / 111325
-                                    ElseIf Meas_ID = 9 Then
-                                        objWriter.WriteLine("       Barcode = " + System.Security.SecurityElement.Escape(row.Cells(Meas_ID).Value))
-                                    ElseIf Meas_ID = 10 Then
+                                        R_hslope = row.Cells(column_num).Value / 111325 / Math.Cos(test_latitude * Math.PI / 180)
+                                        R_vslope = row.Cells(column_num).Value / 111325
+                                    ElseIf column_num = 9 Then
+                                        objWriter.WriteLine("       Barcode = " + System.Security.SecurityElement.Escape(row.Cells(column_num).Value))
+                                    ElseIf column_num = 10 Then
                                         objWriter.WriteLine("       Standard Comments:")
                                         ' The cell holds the digit summary built during upload,
                                         ' for example "13" for slots 1 and 3.
-                                        If row.Cells(Meas_ID).Value.ToString().Contains("1") Then
+                                        If row.Cells(column_num).Value.ToString().Contains("1") Then
                                             objWriter.WriteLine("         (" + System.Security.SecurityElement.Escape(TextBox1.Text) + ")")
                                             ' Marker colour follows the comment text, not the slot
                                             ' number. Slot 1 text containing "pass" gives green
@@ -432,38 +432,38 @@ Public Class Form1
                                                 Style_ID = 1
                                             End If
                                         End If
-                                        If row.Cells(Meas_ID).Value.ToString().Contains("2") Then
+                                        If row.Cells(column_num).Value.ToString().Contains("2") Then
                                             objWriter.WriteLine("         (" + System.Security.SecurityElement.Escape(TextBox2.Text) + ")")
                                             If (LCase(TextBox2.Text).Contains("fail")) Then
                                                 Style_ID = 2
                                             End If
                                         End If
-                                        If row.Cells(Meas_ID).Value.ToString().Contains("3") Then
+                                        If row.Cells(column_num).Value.ToString().Contains("3") Then
                                             objWriter.WriteLine("         (" + System.Security.SecurityElement.Escape(TextBox3.Text) + ")")
                                         End If
-                                        If row.Cells(Meas_ID).Value.ToString().Contains("4") Then
+                                        If row.Cells(column_num).Value.ToString().Contains("4") Then
                                             objWriter.WriteLine("         (" + System.Security.SecurityElement.Escape(TextBox4.Text) + ")")
                                         End If
-                                        If row.Cells(Meas_ID).Value.ToString().Contains("5") Then
+                                        If row.Cells(column_num).Value.ToString().Contains("5") Then
                                             objWriter.WriteLine("         (" + System.Security.SecurityElement.Escape(TextBox5.Text) + ")")
                                         End If
-                                        If row.Cells(Meas_ID).Value.ToString().Contains("6") Then
+                                        If row.Cells(column_num).Value.ToString().Contains("6") Then
                                             objWriter.WriteLine("         (" + System.Security.SecurityElement.Escape(TextBox6.Text) + ")")
                                         End If
 
-                                    ElseIf Meas_ID = 11 Then
+                                    ElseIf column_num = 11 Then
                                         ' "&" is escaped first, so the entities added after it are
                                         ' not escaped a second time.
-                                        csv_data_string = row.Cells(Meas_ID).Value
+                                        user_comment = row.Cells(column_num).Value
 
                                         'Replace & with &amp;
-                                        csv_data_string = Replace(csv_data_string, "&", "&amp;")
-                                        csv_data_string = Replace(csv_data_string, """", "&quot;")
-                                        csv_data_string = Replace(csv_data_string, "'", "&apos;")
-                                        csv_data_string = Replace(csv_data_string, "<", "&lt;")
-                                        csv_data_string = Replace(csv_data_string, ">", "&gt;")
+                                        user_comment = Replace(user_comment, "&", "&amp;")
+                                        user_comment = Replace(user_comment, """", "&quot;")
+                                        user_comment = Replace(user_comment, "'", "&apos;")
+                                        user_comment = Replace(user_comment, "<", "&lt;")
+                                        user_comment = Replace(user_comment, ">", "&gt;")
 
-                                        objWriter.WriteLine("       User Comment = " + csv_data_string)
+                                        objWriter.WriteLine("       User Comment = " + user_comment)
 
                                         objWriter.WriteLine("     </description>")
 
@@ -540,10 +540,10 @@ Public Class Form1
                         Dim shp_file_data() As Byte
                         Dim shx_file_data() As Byte
                         Dim dbf_file_data() As Byte
-                        Dim maxmin_long As Double
-                        Dim maxmax_long As Double
-                        Dim maxmin_lat As Double
-                        Dim maxmax_lat As Double
+                        Dim min_long As Double
+                        Dim max_long As Double
+                        Dim min_lat As Double
+                        Dim max_lat As Double
                         Dim C As Long
 
                         ReDim dbf_file_data(416) ' set the size of the dbf header
@@ -680,7 +680,7 @@ Public Class Form1
                         'start .shp and .shx file headers
 
                         Dim C_shp As Long = 0
-                        Dim C2 As Long = 0
+                        Dim C_shx As Long = 0
                         Dim Bytes() As Byte
 
                         ' The shapefile file code, and below it the lengths, record numbers and
@@ -726,15 +726,15 @@ Public Class Form1
                         ' Records start right after the 100-byte header. Bytes 68 to 99, the Z and
                         ' M ranges, stay zero.
                         C_shp = 100
-                        C2 = 100
+                        C_shx = 100
 
                         Record_count = 1 ' set the default id number
                         ' These start values lie outside any real coordinate, so the first point
                         ' sets both bounds. If no row has a position, they are written unchanged.
-                        maxmin_long = 360
-                        maxmax_long = -360
-                        maxmin_lat = 90
-                        maxmax_lat = -90
+                        min_long = 360
+                        max_long = -360
+                        min_lat = 90
+                        max_lat = -90
 
                         For Each row As DataGridViewRow In DataGridView1.Rows
 
@@ -766,7 +766,7 @@ Public Class Form1
                                 ' two 8-byte doubles. Each index entry takes 8 bytes and each
                                 ' dBase record 119.
                                 ReDim Preserve shp_file_data(C_shp + 27)  'create space to add data to shp file
-                                ReDim Preserve shx_file_data(C2 + 7)  'create space to add data to shx file
+                                ReDim Preserve shx_file_data(C_shx + 7)  'create space to add data to shx file
                                 ReDim Preserve dbf_file_data(C + 118)  'create space to add data to dbf file
 
                                 dbf_file_data(C) = 32 'record flag (space marks a valid record)
@@ -918,8 +918,8 @@ Public Class Form1
                                 ' Write data to shx file - record offset followed by length (always 10)
                                 Bytes = ReverseBytes(BitConverter.GetBytes(50 + ((Record_count - 1) * 14)))
                                 For Each B In Bytes
-                                    shx_file_data(C2) = B
-                                    C2 = C2 + 1
+                                    shx_file_data(C_shx) = B
+                                    C_shx = C_shx + 1
                                 Next
 
                                 ' Write the record number to the shp file
@@ -934,8 +934,8 @@ Public Class Form1
                                 Bytes = ReverseBytes(BitConverter.GetBytes(10))
                                 For Each B In Bytes
                                     shp_file_data(C_shp) = B
-                                    shx_file_data(C2) = B
-                                    C2 = C2 + 1
+                                    shx_file_data(C_shx) = B
+                                    C_shx = C_shx + 1
                                     C_shp = C_shp + 1 'add the contentLength to data file length
                                 Next
 
@@ -966,8 +966,8 @@ Public Class Form1
                                 ' column order.
                                 X = Convert_Data_2_Decimal(row.Cells(7).Value)
 
-                                If X < maxmin_long Then maxmin_long = X
-                                If X > maxmax_long Then maxmax_long = X
+                                If X < min_long Then min_long = X
+                                If X > max_long Then max_long = X
 
                                 Bytes = BitConverter.GetBytes(X)
                                 For Each B In Bytes
@@ -978,8 +978,8 @@ Public Class Form1
                                 'Write Latitude Value
 
                                 Y = Convert_Data_2_Decimal(row.Cells(6).Value)
-                                If Y < maxmin_lat Then maxmin_lat = Y
-                                If Y > maxmax_lat Then maxmax_lat = Y
+                                If Y < min_lat Then min_lat = Y
+                                If Y > max_lat Then max_lat = Y
 
                                 Bytes = BitConverter.GetBytes(Y)
                                 For Each B In Bytes
@@ -1033,32 +1033,32 @@ Public Class Form1
                         ' The bounding box at bytes 36 to 67 is identical in both headers.
                         C_shp = 36
 
-                        'Write X Min (maxmin_long)
-                        Bytes = BitConverter.GetBytes(maxmin_long)
+                        'Write X Min (min_long)
+                        Bytes = BitConverter.GetBytes(min_long)
                         For Each B In Bytes
                             shp_file_data(C_shp) = B
                             shx_file_data(C_shp) = B
                             C_shp = C_shp + 1
                         Next
 
-                        'Write Y Min (maxmin_lat)
-                        Bytes = BitConverter.GetBytes(maxmin_lat)
+                        'Write Y Min (min_lat)
+                        Bytes = BitConverter.GetBytes(min_lat)
                         For Each B In Bytes
                             shp_file_data(C_shp) = B
                             shx_file_data(C_shp) = B
                             C_shp = C_shp + 1
                         Next
 
-                        'Write X Max (maxmax_long)
-                        Bytes = BitConverter.GetBytes(maxmax_long)
+                        'Write X Max (max_long)
+                        Bytes = BitConverter.GetBytes(max_long)
                         For Each B In Bytes
                             shp_file_data(C_shp) = B
                             shx_file_data(C_shp) = B
                             C_shp = C_shp + 1
                         Next
 
-                        'Write Y Max (maxmax_lat)
-                        Bytes = BitConverter.GetBytes(maxmax_lat)
+                        'Write Y Max (max_lat)
+                        Bytes = BitConverter.GetBytes(max_lat)
                         For Each B In Bytes
                             shp_file_data(C_shp) = B
                             shx_file_data(C_shp) = B
@@ -1567,7 +1567,7 @@ Public Class Form1
         Dim comment_num As Integer
         Dim comment_value
         Dim Serial_Port_1 As System.IO.Ports.SerialPort
-        Dim Abort_Program As Integer = 0
+        Dim Write_Failed As Integer = 0
 
         ' Read in Com port number from option settings file
         Read_Last_Serial_Port()
@@ -1609,7 +1609,7 @@ Public Class Form1
             Catch ex As Exception
                 MsgBox(ex.Message)
 
-                Abort_Program = 1
+                Write_Failed = 1
 
                 Exit For
             End Try
@@ -1617,7 +1617,7 @@ Public Class Form1
         Next
 
         ' The status line changes only when all six slots were acknowledged.
-        If Abort_Program = 0 Then
+        If Write_Failed = 0 Then
             StatusLabel.Text = "Comments Updated " & DateTime.Now
         End If
 
