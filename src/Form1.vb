@@ -1264,7 +1264,7 @@ Public Class Form1
         SerialPort1.Handshake = System.IO.Ports.Handshake.None
         SerialPort1.WriteTimeout = 500
         SerialPort1.ReadTimeout = 1000
-        ' ReadLine stops at LF only, so a CR before it stays in the returned text. The Chr(13)
+        ' ReadLine stops at LF only, so a CR before it stays in the returned text. The vbCr
         ' trims below and in the CSV save remove it.
         SerialPort1.NewLine = vbLf
 
@@ -1393,8 +1393,8 @@ Public Class Form1
             For i = 0 To 5
 
                 datainputstring = SerialPort1.ReadLine()  '  reads the line "COM1=   OK"
-                datainputstring = datainputstring.Trim(Chr(10))
-                datainputstring = datainputstring.Trim(Chr(13))
+                datainputstring = datainputstring.Trim(vbLf)
+                datainputstring = datainputstring.Trim(vbCr)
                 datainputstring = datainputstring.Trim(Chr(32))
 
                 ' The first eight characters of each slot line are dropped. A line of seven
@@ -1426,7 +1426,7 @@ Public Class Form1
             If datainputstring.Length > 7 Then
                 datainputstring = datainputstring.Substring(8)
                 datainputstring = datainputstring.Trim(Chr(32))  'remove any trailing spaces
-                datainputstring = datainputstring.Trim(Chr(13))  'remove any trailing carriage returns 
+                datainputstring = datainputstring.Trim(vbCr)  'remove any trailing carriage returns 
                 TextBox7.Text = datainputstring & " - " & GetDatumName(datainputstring)
             Else
                 TextBox7.Text = "100 - " & GetDatumName(datainputstring)
@@ -1540,8 +1540,8 @@ Public Class Form1
 
             For i = 0 To 5
                 datainputstring = Serial_Port_1.ReadLine()  '  reads the line "COM1=   OK"
-                datainputstring = datainputstring.Trim(Chr(10))
-                datainputstring = datainputstring.Trim(Chr(13))
+                datainputstring = datainputstring.Trim(vbLf)
+                datainputstring = datainputstring.Trim(vbCr)
                 datainputstring = datainputstring.Trim(Chr(32))
 
                 If datainputstring.Length > 7 Then
@@ -1595,8 +1595,8 @@ Public Class Form1
         ' Slot i is sent as "COM<i+1>=text", for example "COM3=Faded". The trims are written back
         ' to the boxes so they show exactly what was sent.
         For comment_num = 0 To 5
-            textboxes(comment_num).Text = textboxes(comment_num).Text.Trim(Chr(10))
-            textboxes(comment_num).Text = textboxes(comment_num).Text.Trim(Chr(13))
+            textboxes(comment_num).Text = textboxes(comment_num).Text.Trim(vbLf)
+            textboxes(comment_num).Text = textboxes(comment_num).Text.Trim(vbCr)
             textboxes(comment_num).Text = textboxes(comment_num).Text.Trim(Chr(32))
             'write out the stored comments
             comment_value = "COM" + (comment_num + 1).ToString + "=" + textboxes(comment_num).Text
