@@ -112,7 +112,7 @@ Public Class Form1
             csv_output_gps_datum = True
         End If
 
-        'Step 1: Load kml filtering options
+        'Load kml filtering options
 
         If My.Computer.FileSystem.FileExists("c:\Documents and Settings\All Users\Application Data\ElteFen 922\kml_options.txt") Then
 
@@ -161,7 +161,7 @@ Public Class Form1
 
         End If
 
-        ' Step 2 - Allow users to choose filename and write data to file in format of their choice
+        ' Allow users to choose filename and write data to file in format of their choice
 
         If My.Computer.FileSystem.FileExists("c:\Documents and Settings\All Users\Application Data\ElteFen 922\saved_files_location.txt") Then
 
